@@ -885,6 +885,7 @@ Public Class Main
                                             System.Windows.Forms.Application.DoEvents()
 
                                             Dim OBLAME As Process = Process.GetProcessById(ProcessId)
+                                            If OBLAME.HasExited Then Exit While
                                         End If
                                     End While
                                 Catch ex As Exception
@@ -1258,7 +1259,7 @@ abbed:
         Do While Bass.BASS_ChannelIsActive(EncStream) = Bass.PlayingMode.Playing
 
             ReDim Preserve buff(Bass.BASS_ChannelGetData(EncStream, buff(0), 300000) - 1)
-            Dim ret As Long = Bass.BASS_Encode_Write(EncStream, buff(0), UBound(buff))
+            Dim ret As Long = Bass.BASS_Encode_Write(EncStream, buff(0), UBound(buff) + 1)
             cThisBytes += 300000
             UpdateProgress(100 / (ln / 100 / (cThisBytes / 100)))
             'we need to sleep for a little bit here

@@ -49,6 +49,10 @@ Public Class Bass
         Public Encoder As Process
         Public EncoderArguments As String
         Public Target As String
+
+        Public Function BlockAlign() As Short
+            Return CShort(Info.chan * If(Info.flags And BASS_SAMPLE_8BITS, 1, 2))
+        End Function
     End Class
 
     Private Shared ReadOnly Channels As New Dictionary(Of Integer, Channel)
@@ -181,8 +185,7 @@ Public Class Bass
         If stream.Decode Then
             Return If(stream.Position < stream.Length, PlayingMode.Playing, PlayingMode.Stopped)
         End If
-        Dim bytesPerSecond As Integer = stream.Info.freq * stream.Info.chan * If(stream.Info.flags And BASS_SAMPLE_8BITS, 1, 2)
-        If stream.PlayStart.HasValue AndAlso (Date.Now - stream.PlayStart.Value).TotalSeconds < stream.Length / bytesPerSecond Then
+        If stream.PlayStart.HasValue AndAlso (Date.Now - stream.PlayStart.Value).TotalSeconds < stream.Length / (stream.Info.freq * stream.BlockAlign) Then
             Return PlayingMode.Playing
         End If
         Return PlayingMode.Stopped
@@ -224,7 +227,6 @@ Public Class Bass
         stream.Encoder = StartEncoder(words(0), arguments)
         Dim header As New MemoryStream
         Dim writer As New BinaryWriter(header)
-        Dim blockAlign As Short = CShort(stream.Info.chan * If(stream.Info.flags And BASS_SAMPLE_8BITS, 1, 2))
         writer.Write(Text.Encoding.ASCII.GetBytes("RIFF"))
         writer.Write(CInt(stream.Length + 36))
         writer.Write(Text.Encoding.ASCII.GetBytes("WAVEfmt "))
@@ -232,9 +234,9 @@ Public Class Bass
         writer.Write(1S)
         writer.Write(CShort(stream.Info.chan))
         writer.Write(stream.Info.freq)
-        writer.Write(stream.Info.freq * blockAlign)
-        writer.Write(blockAlign)
-        writer.Write(CShort(blockAlign \ stream.Info.chan * 8))
+        writer.Write(stream.Info.freq * stream.BlockAlign)
+        writer.Write(stream.BlockAlign)
+        writer.Write(CShort(If(stream.Info.flags And BASS_SAMPLE_8BITS, 8, 16)))
         writer.Write(Text.Encoding.ASCII.GetBytes("data"))
         writer.Write(CInt(stream.Length))
         stream.Encoder.StandardInput.BaseStream.Write(header.ToArray, 0, CInt(header.Length))
