@@ -41,7 +41,7 @@ Public Class Bass
     ' A disc stream, or a WMA file being written.
     Private Class Channel
         Public Info As BASS_CHANNELINFO
-        Public Data As FileStream
+        Public Data As Stream
         Public Length As Long
         Public Position As Long
         Public Decode As Boolean

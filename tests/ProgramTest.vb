@@ -123,12 +123,15 @@ Public MustInherit Class ProgramTest
         IO.File.Delete(raw)
     End Function
 
-    ' The tone's frequency, from the left channel's rising zero crossings.
+    ' The tone's frequency, from the left channel's rises from below -2000 to above 2000.
     Protected Shared Function ToneFrequency(ByVal file As String) As Double
         Dim pcm As Byte() = DecodePcm(file)
         Dim crossings As Integer
-        For i As Integer = 4 To pcm.Length - 4 Step 4
-            If BitConverter.ToInt16(pcm, i - 4) < 0 AndAlso BitConverter.ToInt16(pcm, i) >= 0 Then crossings += 1
+        Dim low As Boolean
+        For i As Integer = 0 To pcm.Length - 4 Step 4
+            Dim sample As Short = BitConverter.ToInt16(pcm, i)
+            If low AndAlso sample > 2000 Then crossings += 1
+            low = (low AndAlso sample <= 2000) OrElse sample < -2000
         Next
         Return crossings / (pcm.Length / 4 / 44100)
     End Function
