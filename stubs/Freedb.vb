@@ -60,24 +60,8 @@ Namespace Freedb
         Friend ReadOnly Items As New List(Of QueryResult)
 
         Public Function GetEnumerator() As IQueryResultEnumerator
-            Return New QueryResultEnumerator With {.Items = Items.GetEnumerator}
+            Return New ListEnumerator With {.Items = Items.GetEnumerator}
         End Function
-
-        Private Class QueryResultEnumerator
-            Implements IQueryResultEnumerator
-
-            Public Items As List(Of QueryResult).Enumerator
-
-            Public Function MoveNext() As Boolean Implements IQueryResultEnumerator.MoveNext
-                Return Items.MoveNext()
-            End Function
-
-            Public ReadOnly Property Current As QueryResult Implements IQueryResultEnumerator.Current
-                Get
-                    Return Items.Current
-                End Get
-            End Property
-        End Class
 
     End Class
 
@@ -135,24 +119,32 @@ Namespace Freedb
         Friend ReadOnly Items As New List(Of Track)
 
         Public Function GetEnumerator() As ITrackEnumerator
-            Return New TrackEnumerator With {.Items = Items.GetEnumerator}
+            Return New ListEnumerator With {.Items = Items.GetEnumerator}
         End Function
 
-        Private Class TrackEnumerator
-            Implements ITrackEnumerator
+    End Class
 
-            Public Items As List(Of Track).Enumerator
+    ' Walks the items of a QueryResultCollection or a TrackCollection.
+    Friend Class ListEnumerator
+        Implements IQueryResultEnumerator, ITrackEnumerator
 
-            Public Function MoveNext() As Boolean Implements ITrackEnumerator.MoveNext
-                Return Items.MoveNext()
-            End Function
+        Public Items As IEnumerator
 
-            Public ReadOnly Property Current As Track Implements ITrackEnumerator.Current
-                Get
-                    Return Items.Current
-                End Get
-            End Property
-        End Class
+        Public Function MoveNext() As Boolean Implements IQueryResultEnumerator.MoveNext, ITrackEnumerator.MoveNext
+            Return Items.MoveNext()
+        End Function
+
+        Private ReadOnly Property CurrentResult As QueryResult Implements IQueryResultEnumerator.Current
+            Get
+                Return DirectCast(Items.Current, QueryResult)
+            End Get
+        End Property
+
+        Private ReadOnly Property CurrentTrack As Track Implements ITrackEnumerator.Current
+            Get
+                Return DirectCast(Items.Current, Track)
+            End Get
+        End Property
 
     End Class
 
