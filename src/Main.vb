@@ -470,7 +470,7 @@ Public Class Main
 
             If DropDevicew.Items.Count > 0 Then
 
-                If ini.ReadInteger("GENERAL", "DRIVE", 0) <= DropDevicew.Items.Count - 1 Then
+                If ini.ReadInteger("GENERAL", "DRIVE", 0) >= 0 AndAlso ini.ReadInteger("GENERAL", "DRIVE", 0) <= DropDevicew.Items.Count - 1 Then
                     DropDevicew.SelectedIndex = ini.ReadInteger("GENERAL", "DRIVE", 0)
                 Else
                     DropDevicew.SelectedIndex = 0
@@ -700,10 +700,11 @@ Public Class Main
                     If DropFormat.SelectedItem.ToString = "WMA" Then
                         newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".wma", thiszero)
                         If CreateOutputdir(newfilename) = False Then
+                            Bass.BASS_StreamFree(Decstream)
                             GoTo abbed
                         End If
 
-                        Dim Encstream As Integer = Bass.BASS_WMA_EncodeOpenFile(44100, 2, 65536, WMAFreqs(ini.ReadInteger("GENERAL", "WMARATE", 5)) * 1000, newfilename)
+                        Dim Encstream As Integer = Bass.BASS_WMA_EncodeOpenFile(44100, 2, 65536, WMAFreqs(ini.ReadInteger("GENERAL", "WMARATE", 6)) * 1000, newfilename)
 
                         'Set tags
                         Bass.BASS_WMA_EncodeSetTag(Encstream, "Title", t.Title.Text)
@@ -716,8 +717,8 @@ Public Class Main
                         Bass.BASS_WMA_EncodeSetTag(Encstream, "", "")
 
                         'Start encoding
-                        ReDim buff(699999)
                         Do While Bass.BASS_ChannelIsActive(Decstream) = Bass.PlayingMode.Playing
+                            ReDim buff(699999)
                             ReDim Preserve buff(Bass.BASS_ChannelGetData(Decstream, buff(0), 600000) - 1)
                             Bass.BASS_WMA_EncodeWrite(Encstream, buff(0), UBound(buff) + 1)
                             thisbytes += 600000
@@ -778,6 +779,7 @@ Public Class Main
                             Else
                                 newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".wav", thiszero)
                                 If CreateOutputdir(newfilename) = False Then
+                                    Bass.BASS_StreamFree(Decstream)
                                     GoTo abbed
                                 End If
 
@@ -788,9 +790,9 @@ Public Class Main
                             FilePut(rip, dataheader)
 
                             Dim count As Integer = 0
-                            ReDim buff(699999)
 
                             Do While Bass.BASS_ChannelIsActive(Decstream) = Bass.PlayingMode.Playing
+                                ReDim buff(699999)
                                 ReDim Preserve buff(Bass.BASS_ChannelGetData(Decstream, buff(0), 600000) - 1)
                                 FilePut(rip, buff)
                                 count = Bass.BASS_ChannelGetPosition(Decstream)
@@ -902,6 +904,7 @@ Public Class Main
                                 'encode to OGG
                                 newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".ogg", thiszero)
                                 If CreateOutputdir(newfilename) = False Then
+                                    Bass.BASS_StreamFree(Decstream)
                                     GoTo abbed
                                 End If
                                 Dim runfile As System.IO.StreamWriter
@@ -929,12 +932,12 @@ Public Class Main
                                     End If
                                 End If
                                 Dim pp As String
-                                runfile.WriteLine("oggenc -q " & Trim(ini.ReadString("General", "OggQuality", "3")) & " " & extratxt & "~tmp.wav" & " ~tmp.ogg")
+                                runfile.WriteLine("oggenc -q " & Trim(ini.ReadString("General", "OggQuality", "5")) & " " & extratxt & "~tmp.wav" & " ~tmp.ogg")
                                 If Mid(TxtPath.Text, 1, 2) = "\\" Then
-                                    pp = ("oggenc -q " & Trim(ini.ReadString("General", "OggQuality", "3")) & " " & extratxt & "-o ~tmp.ogg" & " -")
+                                    pp = ("oggenc -q " & Trim(ini.ReadString("General", "OggQuality", "5")) & " " & extratxt & "-o ~tmp.ogg" & " -")
 
                                 Else
-                                    pp = ("oggenc -q " & Trim(ini.ReadString("General", "OggQuality", "3")) & " " & extratxt & "-o " & """" & newfilename & """" & " -")
+                                    pp = ("oggenc -q " & Trim(ini.ReadString("General", "OggQuality", "5")) & " " & extratxt & "-o " & """" & newfilename & """" & " -")
 
                                 End If
 
@@ -943,6 +946,7 @@ Public Class Main
 
                                 txtarg = """" + Application.StartupPath + "\runit.bat" + """"
                                 EncodeStream(Decstream, pp, t.LngLength.Text)
+                                Bass.BASS_StreamFree(Decstream)
 
                                 If Me.Created = False Or DoCancel = True Then
                                     GoTo abbed
@@ -965,6 +969,7 @@ Public Class Main
 
                                 batfile = batfile & " " & """" & BatchArg(newfilename) & """"
                                 If CreateOutputdir(newfilename) = False Then
+                                    Bass.BASS_StreamFree(Decstream)
                                     GoTo abbed
                                 End If
 
@@ -1012,6 +1017,7 @@ Public Class Main
                                 txtarg = """" + Application.StartupPath + "\runit.bat" + """"
 
                                 EncodeStream(Decstream, ExtraTx2, t.LngLength.Text)
+                                Bass.BASS_StreamFree(Decstream)
 
                                 If Me.Created = False Or DoCancel = True Then
                                     GoTo abbed
@@ -1255,8 +1261,8 @@ abbed:
         Bass.BASS_Encode_Start(EncStream, EncCmd, 0, 0, 0)
         Dim cThisBytes As Long
         Dim buff() As Byte
-        ReDim buff(299999)
         Do While Bass.BASS_ChannelIsActive(EncStream) = Bass.PlayingMode.Playing
+            ReDim buff(299999)
 
             ReDim Preserve buff(Bass.BASS_ChannelGetData(EncStream, buff(0), 300000) - 1)
             Dim ret As Long = Bass.BASS_Encode_Write(EncStream, buff(0), UBound(buff) + 1)
@@ -1398,12 +1404,16 @@ endit:
             Exit Sub
         End If
         Dim ScreenBrush As New System.Drawing.SolidBrush(Color.Green)
+        pg.Dispose()
+        Dim OldImage As Image = PicProg.Image
         PicProg.Image = New Bitmap(PicProg.Width, PicProg.Height)
+        If Not OldImage Is Nothing Then OldImage.Dispose()
 
         pg = Graphics.FromImage(PicProg.Image)
         pg.Clear(Color.White)
         pg.FillRectangle(ScreenBrush, New Rectangle(0, 0, PicProg.Width * (percent / 100), PicProg.Height))
         PicProg.Refresh()
+        ScreenBrush.Dispose()
 
     End Sub
 

@@ -75,7 +75,7 @@ Public Class Settings
         TrackFlac.Value = ini.ReadInteger("GENERAL", "FlacLevel", 6)
 
         lblStatOgg.Text = Trim(CStr(TrackOgg.Value - 1))
-        TrackWMA.Value = ini.ReadInteger("GENERAL", "WMARATE", 5)
+        TrackWMA.Value = ini.ReadInteger("GENERAL", "WMARATE", 6)
         lblstatwma.Text = WMAFreqs(TrackWMA.Value).ToString & " kb/s"
         lblflacstat.Text = TrackFlac.Value.ToString
         TxtFormat.Text = ini.ReadString("GENERAL", "FolderFormat", "<artist>\<album>\<number>-<title>")

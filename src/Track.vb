@@ -20,9 +20,11 @@ Public Class Track
             ' label is empty or not numeric.
             PlayCdStream = Bass.BASS_CD_StreamCreate(GlobalDriveNum, CInt(TrackNbr.Text) - 1, 0)
             Bass.BASS_ChannelPlay(PlayCdStream, 1)
-            GlobalTrack = CInt(TrackNbr.Text) - 1
+            ' Without a stream (a data track, or no disc) no track plays, and the drive timer then
+            ' shows Play on every row.
+            GlobalTrack = IIf(PlayCdStream = 0, -1, CInt(TrackNbr.Text) - 1)
             DoPlay = True
-            shouldbeplaying = True
+            shouldbeplaying = (PlayCdStream <> 0)
             System.Windows.Forms.Application.DoEvents()
 
         Else

@@ -20,6 +20,14 @@ Public Class DiscTests
     End Sub
 
     <Fact>
+    Public Sub AWindowClosedBeforeTheDriveWasFoundStillSelectsItAtTheNextStart()
+        Dim early As New Main
+        early.Show()
+        early.Close()
+        Assert.Equal("[D:\]   STUB CD-ROM", OpenMain().DropDevicew.SelectedItem)
+    End Sub
+
+    <Fact>
     Public Sub AnEmptyDriveShowsNoTracks()
         Dim window As Main = OpenMain()
         Assert.Empty(Rows(window))
