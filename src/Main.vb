@@ -84,7 +84,7 @@ Public Class Main
 #Region "Border"
 
     Private mdown As Boolean = False
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         DeleteTempFiles()
 
@@ -136,7 +136,7 @@ Public Class Main
 
     End Sub
 
-    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
+    Private Sub Main_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         mdown = True
 
         oldmouseposx = Cursor.Position.X
@@ -144,12 +144,12 @@ Public Class Main
 
     End Sub
 
-    Private Sub Form1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
+    Private Sub Main_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
         mdown = False
 
     End Sub
 
-    Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub Main_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
 
         If mdown = True Then
             Me.Left = Me.Left + (Cursor.Position.X - oldmouseposx)
@@ -546,7 +546,7 @@ Public Class Main
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdWWW.Click
+    Private Sub CmdWWW_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdWWW.Click
         GoToCalviRo()
     End Sub
 
@@ -1212,7 +1212,7 @@ abbed:
 
     End Function
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCancel.Click
+    Private Sub CmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCancel.Click
         DoCancel = True
     End Sub
 

@@ -150,7 +150,7 @@ Public Class Settings
         CmdApply.Enabled = True
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtFormatold.TextChanged
+    Private Sub TxtFormatold_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtFormatold.TextChanged
         CmdApply.Enabled = True
     End Sub
 
@@ -159,12 +159,12 @@ Public Class Settings
         lblstat.Text = MP3Freqs(TrackBar1.Value).ToString & " kb/s"
     End Sub
 
-    Private Sub TrackBar2_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackOgg.Scroll
+    Private Sub TrackOgg_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackOgg.Scroll
         lblStatOgg.Text = Trim(CStr(TrackOgg.Value - 1))
         CmdApply.Enabled = True
     End Sub
 
-    Private Sub TrackBar3_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackWMA.Scroll
+    Private Sub TrackWMA_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackWMA.Scroll
         lblstatwma.Text = WMAFreqs(TrackWMA.Value).ToString & " kb/s"
         CmdApply.Enabled = True
     End Sub
@@ -192,7 +192,7 @@ Public Class Settings
         CmdApply.Enabled = True
     End Sub
 
-    Private Sub TrackBar4_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackFlac.Scroll
+    Private Sub TrackFlac_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackFlac.Scroll
         lblflacstat.Text = TrackFlac.Value.ToString
         CmdApply.Enabled = True
     End Sub
