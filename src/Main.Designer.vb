@@ -14,9 +14,9 @@ Partial Class Main
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PicMinimize As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents PicClose As System.Windows.Forms.PictureBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
@@ -26,10 +26,10 @@ Partial Class Main
     Friend WithEvents Label7 As System.Windows.Forms.Label
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents Label9 As System.Windows.Forms.Label
-    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents CmdBrowse As System.Windows.Forms.Button
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents Label11 As System.Windows.Forms.Label
-    Friend WithEvents DropDevicew As System.Windows.Forms.ComboBox
+    Friend WithEvents DropDevice As System.Windows.Forms.ComboBox
     Friend WithEvents TxtYear As System.Windows.Forms.TextBox
     Friend WithEvents TxtGenre As System.Windows.Forms.TextBox
     Friend WithEvents TxtAlbum As System.Windows.Forms.TextBox
@@ -62,9 +62,9 @@ Partial Class Main
         Me.CmdSettings = New System.Windows.Forms.Button()
         Me.CmdAbout = New System.Windows.Forms.Button()
         Me.CmdExit = New System.Windows.Forms.Button()
-        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.PicMinimize = New System.Windows.Forms.PictureBox()
         Me.PictureBox2 = New System.Windows.Forms.PictureBox()
-        Me.PictureBox3 = New System.Windows.Forms.PictureBox()
+        Me.PicClose = New System.Windows.Forms.PictureBox()
         Me.PanelCDInfo = New System.Windows.Forms.Panel()
         Me.TxtYear = New System.Windows.Forms.TextBox()
         Me.Label4 = New System.Windows.Forms.Label()
@@ -82,9 +82,9 @@ Partial Class Main
         Me.PanelOutput = New System.Windows.Forms.Panel()
         Me.DropFormat = New System.Windows.Forms.ComboBox()
         Me.Label11 = New System.Windows.Forms.Label()
-        Me.DropDevicew = New System.Windows.Forms.ComboBox()
+        Me.DropDevice = New System.Windows.Forms.ComboBox()
         Me.Label10 = New System.Windows.Forms.Label()
-        Me.Button6 = New System.Windows.Forms.Button()
+        Me.CmdBrowse = New System.Windows.Forms.Button()
         Me.TxtPath = New System.Windows.Forms.TextBox()
         Me.Label9 = New System.Windows.Forms.Label()
         Me.TimerCheckDrive = New System.Windows.Forms.Timer(Me.components)
@@ -149,14 +149,14 @@ Partial Class Main
         Me.CmdExit.TabIndex = 6
         Me.CmdExit.Text = "Exit"
         '
-        'PictureBox1
+        'PicMinimize
         '
-        Me.PictureBox1.BackColor = System.Drawing.Color.Transparent
-        Me.PictureBox1.Location = New System.Drawing.Point(565, 21)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(23, 23)
-        Me.PictureBox1.TabIndex = 7
-        Me.PictureBox1.TabStop = False
+        Me.PicMinimize.BackColor = System.Drawing.Color.Transparent
+        Me.PicMinimize.Location = New System.Drawing.Point(565, 21)
+        Me.PicMinimize.Name = "PicMinimize"
+        Me.PicMinimize.Size = New System.Drawing.Size(23, 23)
+        Me.PicMinimize.TabIndex = 7
+        Me.PicMinimize.TabStop = False
         '
         'PictureBox2
         '
@@ -166,14 +166,14 @@ Partial Class Main
         Me.PictureBox2.TabIndex = 7
         Me.PictureBox2.TabStop = False
         '
-        'PictureBox3
+        'PicClose
         '
-        Me.PictureBox3.BackColor = System.Drawing.Color.Transparent
-        Me.PictureBox3.Location = New System.Drawing.Point(600, 22)
-        Me.PictureBox3.Name = "PictureBox3"
-        Me.PictureBox3.Size = New System.Drawing.Size(23, 23)
-        Me.PictureBox3.TabIndex = 8
-        Me.PictureBox3.TabStop = False
+        Me.PicClose.BackColor = System.Drawing.Color.Transparent
+        Me.PicClose.Location = New System.Drawing.Point(600, 22)
+        Me.PicClose.Name = "PicClose"
+        Me.PicClose.Size = New System.Drawing.Size(23, 23)
+        Me.PicClose.TabIndex = 8
+        Me.PicClose.TabStop = False
         '
         'PanelCDInfo
         '
@@ -324,9 +324,9 @@ Partial Class Main
         Me.PanelOutput.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.PanelOutput.Controls.Add(Me.DropFormat)
         Me.PanelOutput.Controls.Add(Me.Label11)
-        Me.PanelOutput.Controls.Add(Me.DropDevicew)
+        Me.PanelOutput.Controls.Add(Me.DropDevice)
         Me.PanelOutput.Controls.Add(Me.Label10)
-        Me.PanelOutput.Controls.Add(Me.Button6)
+        Me.PanelOutput.Controls.Add(Me.CmdBrowse)
         Me.PanelOutput.Controls.Add(Me.TxtPath)
         Me.PanelOutput.Controls.Add(Me.Label9)
         Me.PanelOutput.Location = New System.Drawing.Point(40, 352)
@@ -351,13 +351,13 @@ Partial Class Main
         Me.Label11.TabIndex = 18
         Me.Label11.Text = "Output Format:"
         '
-        'DropDevicew
+        'DropDevice
         '
-        Me.DropDevicew.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.DropDevicew.Location = New System.Drawing.Point(88, 32)
-        Me.DropDevicew.Name = "DropDevicew"
-        Me.DropDevicew.Size = New System.Drawing.Size(296, 21)
-        Me.DropDevicew.TabIndex = 17
+        Me.DropDevice.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.DropDevice.Location = New System.Drawing.Point(88, 32)
+        Me.DropDevice.Name = "DropDevice"
+        Me.DropDevice.Size = New System.Drawing.Size(296, 21)
+        Me.DropDevice.TabIndex = 17
         '
         'Label10
         '
@@ -368,15 +368,15 @@ Partial Class Main
         Me.Label10.TabIndex = 16
         Me.Label10.Text = "CD Device:"
         '
-        'Button6
+        'CmdBrowse
         '
-        Me.Button6.BackColor = System.Drawing.Color.White
-        Me.Button6.ForeColor = System.Drawing.Color.FromArgb(CType(0, Byte), CType(0, Byte), CType(64, Byte))
-        Me.Button6.Location = New System.Drawing.Point(440, 8)
-        Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(104, 20)
-        Me.Button6.TabIndex = 15
-        Me.Button6.Text = "Browse"
+        Me.CmdBrowse.BackColor = System.Drawing.Color.White
+        Me.CmdBrowse.ForeColor = System.Drawing.Color.FromArgb(CType(0, Byte), CType(0, Byte), CType(64, Byte))
+        Me.CmdBrowse.Location = New System.Drawing.Point(440, 8)
+        Me.CmdBrowse.Name = "CmdBrowse"
+        Me.CmdBrowse.Size = New System.Drawing.Size(104, 20)
+        Me.CmdBrowse.TabIndex = 15
+        Me.CmdBrowse.Text = "Browse"
         '
         'TxtPath
         '
@@ -469,8 +469,8 @@ Partial Class Main
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.PanelTracks)
         Me.Controls.Add(Me.PanelCDInfo)
-        Me.Controls.Add(Me.PictureBox3)
-        Me.Controls.Add(Me.PictureBox1)
+        Me.Controls.Add(Me.PicClose)
+        Me.Controls.Add(Me.PicMinimize)
         Me.Controls.Add(Me.CmdExit)
         Me.Controls.Add(Me.CmdAbout)
         Me.Controls.Add(Me.CmdSettings)

@@ -162,13 +162,13 @@ Public Class Main
 
 #End Region
 
-    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
+    Private Sub PicMinimize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PicMinimize.Click
         Me.WindowState = FormWindowState.Minimized
         System.Windows.Forms.Application.DoEvents()
 
     End Sub
 
-    Private Sub PictureBox3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox3.Click
+    Private Sub PicClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PicClose.Click
         Me.Close()
     End Sub
 
@@ -370,7 +370,7 @@ Public Class Main
             myTrack.Title.Text = CDTracks(i).title
 
             'checked
-            myTrack.ChkChk.Checked = True
+            myTrack.ChkRip.Checked = True
 
             'tracknumber
             myTrack.TrackNbr.Text = CDTracks(i).number
@@ -438,7 +438,7 @@ Public Class Main
             End If
         End If
 
-        If DropDevicew.DroppedDown = True Then
+        If DropDevice.DroppedDown = True Then
             TimerCheckDrive.Enabled = True
             Exit Sub
         End If
@@ -460,7 +460,7 @@ Public Class Main
                         drivedescr2 = Replace(drivedescr2, "_", " ")
                         drivedescr2 = Trim(drivedescr2)
                         Dim drivenum2 As Integer = Bass.BASS_CD_GetDriveLetter(i)
-                        DropDevicew.Items.Add("[" + Chr(65 + drivenum2) + ":\]   " + drivedescr2)
+                        DropDevice.Items.Add("[" + Chr(65 + drivenum2) + ":\]   " + drivedescr2)
 
                         Drives.Add(i)
                     End If
@@ -468,12 +468,12 @@ Public Class Main
                 End Try
             Next
 
-            If DropDevicew.Items.Count > 0 Then
+            If DropDevice.Items.Count > 0 Then
 
-                If ini.ReadInteger("GENERAL", "DRIVE", 0) >= 0 AndAlso ini.ReadInteger("GENERAL", "DRIVE", 0) <= DropDevicew.Items.Count - 1 Then
-                    DropDevicew.SelectedIndex = ini.ReadInteger("GENERAL", "DRIVE", 0)
+                If ini.ReadInteger("GENERAL", "DRIVE", 0) >= 0 AndAlso ini.ReadInteger("GENERAL", "DRIVE", 0) <= DropDevice.Items.Count - 1 Then
+                    DropDevice.SelectedIndex = ini.ReadInteger("GENERAL", "DRIVE", 0)
                 Else
-                    DropDevicew.SelectedIndex = 0
+                    DropDevice.SelectedIndex = 0
                 End If
             Else
                 TimerCheckDrive.Enabled = False
@@ -484,7 +484,7 @@ Public Class Main
             System.Threading.Thread.Sleep(500)
         End If
 
-        realdrivenum = Drives.Item(DropDevicew.SelectedIndex)
+        realdrivenum = Drives.Item(DropDevice.SelectedIndex)
         GlobalDriveNum = realdrivenum
 
         If Bass.BASS_CD_DoorIsOpen(realdrivenum) > 0 Then
@@ -518,31 +518,31 @@ Public Class Main
 
     End Sub
 
-    Private Sub DropDevicew_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DropDevicew.SelectedIndexChanged
+    Private Sub DropDevice_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DropDevice.SelectedIndexChanged
         DriveStatusOld = -1
     End Sub
 
-    Private Sub DropDevicew_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDevicew.SelectedValueChanged
+    Private Sub DropDevice_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDevice.SelectedValueChanged
 
     End Sub
 
-    Private Sub DropDevicew_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDevicew.SelectionChangeCommitted
+    Private Sub DropDevice_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDevice.SelectionChangeCommitted
 
     End Sub
 
-    Private Sub DropDevicew_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDevicew.TextChanged
+    Private Sub DropDevice_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDevice.TextChanged
 
     End Sub
 
-    Private Sub DropDevicew_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDevicew.Validated
+    Private Sub DropDevice_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDevice.Validated
 
     End Sub
 
-    Private Sub DropDevicew_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDevicew.DropDown
+    Private Sub DropDevice_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDevice.DropDown
 
     End Sub
 
-    Private Sub DropDevicew_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDevicew.Leave
+    Private Sub DropDevice_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles DropDevice.Leave
 
     End Sub
 
@@ -565,7 +565,7 @@ Public Class Main
     Private Sub SaveSettings()
         'SAVE SETTINGS
 
-        ini.Write("GENERAL", "Drive", DropDevicew.SelectedIndex)
+        ini.Write("GENERAL", "Drive", DropDevice.SelectedIndex)
         ini.Write("GENERAL", "Format", DropFormat.SelectedIndex)
         ini.Write("GENERAL", "Path", TxtPath.Text)
 
@@ -635,7 +635,7 @@ Public Class Main
 
             PanelStatus.Visible = True
             CmdCancel.Visible = True
-            drivenum = Drives.Item(DropDevicew.SelectedIndex)
+            drivenum = Drives.Item(DropDevice.SelectedIndex)
             TimerCheckDrive.Enabled = False
             Bass.BASS_CD_Door(drivenum, Bass.BASSCDDOOR.BASS_CD_DOOR_LOCK)
             Dim totaltracknumber As Integer = 0
@@ -682,7 +682,7 @@ Public Class Main
 
                 Dim fulllen As Long = (t.LngLength.Text)
                 Dim thisbytes As Long = 0
-                If t.ChkChk.Checked = True Then
+                If t.ChkRip.Checked = True Then
                     If t.Title.Text = "" Then
                         t.Title.Text = "Track_" + totaltracknumber.ToString
                     End If
@@ -1127,7 +1127,7 @@ abbed:
 
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
+    Private Sub CmdBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdBrowse.Click
         Dim xForm As New DirectoryDialog
 
         xForm.Title = "Select an output directory"

@@ -22,13 +22,13 @@ Partial Class Settings
     Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents CmdBrowse As System.Windows.Forms.Button
     Friend WithEvents TxtPath As System.Windows.Forms.TextBox
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
-    Friend WithEvents TrackBar1 As System.Windows.Forms.TrackBar
+    Friend WithEvents TrackMP3 As System.Windows.Forms.TrackBar
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents lblstat As System.Windows.Forms.Label
@@ -70,7 +70,7 @@ Partial Class Settings
         Me.ChkTrackNbr = New System.Windows.Forms.CheckBox
         Me.CmdRestore = New System.Windows.Forms.Button
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
-        Me.Button6 = New System.Windows.Forms.Button
+        Me.CmdBrowse = New System.Windows.Forms.Button
         Me.TxtPath = New System.Windows.Forms.TextBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.DropFormat = New System.Windows.Forms.ComboBox
@@ -87,7 +87,7 @@ Partial Class Settings
         Me.lblstat = New System.Windows.Forms.Label
         Me.Label5 = New System.Windows.Forms.Label
         Me.Label4 = New System.Windows.Forms.Label
-        Me.TrackBar1 = New System.Windows.Forms.TrackBar
+        Me.TrackMP3 = New System.Windows.Forms.TrackBar
         Me.TabPage3 = New System.Windows.Forms.TabPage
         Me.GroupBox4 = New System.Windows.Forms.GroupBox
         Me.lblStatOgg = New System.Windows.Forms.Label
@@ -115,7 +115,7 @@ Partial Class Settings
         Me.GroupBox2.SuspendLayout()
         Me.TabPage2.SuspendLayout()
         Me.GroupBox3.SuspendLayout()
-        CType(Me.TrackBar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.TrackMP3, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage3.SuspendLayout()
         Me.GroupBox4.SuspendLayout()
         CType(Me.TrackOgg, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -173,7 +173,7 @@ Partial Class Settings
         '
         'GroupBox1
         '
-        Me.GroupBox1.Controls.Add(Me.Button6)
+        Me.GroupBox1.Controls.Add(Me.CmdBrowse)
         Me.GroupBox1.Controls.Add(Me.TxtPath)
         Me.GroupBox1.Controls.Add(Me.Label1)
         Me.GroupBox1.ForeColor = System.Drawing.Color.Blue
@@ -184,15 +184,15 @@ Partial Class Settings
         Me.GroupBox1.TabStop = False
         Me.GroupBox1.Text = "Output Folder"
         '
-        'Button6
+        'CmdBrowse
         '
-        Me.Button6.BackColor = System.Drawing.Color.White
-        Me.Button6.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.Button6.Location = New System.Drawing.Point(280, 48)
-        Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(32, 20)
-        Me.Button6.TabIndex = 25
-        Me.Button6.Text = "..."
+        Me.CmdBrowse.BackColor = System.Drawing.Color.White
+        Me.CmdBrowse.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.CmdBrowse.Location = New System.Drawing.Point(280, 48)
+        Me.CmdBrowse.Name = "CmdBrowse"
+        Me.CmdBrowse.Size = New System.Drawing.Size(32, 20)
+        Me.CmdBrowse.TabIndex = 25
+        Me.CmdBrowse.Text = "..."
         '
         'TxtPath
         '
@@ -304,7 +304,7 @@ Partial Class Settings
         Me.GroupBox3.Controls.Add(Me.lblstat)
         Me.GroupBox3.Controls.Add(Me.Label5)
         Me.GroupBox3.Controls.Add(Me.Label4)
-        Me.GroupBox3.Controls.Add(Me.TrackBar1)
+        Me.GroupBox3.Controls.Add(Me.TrackMP3)
         Me.GroupBox3.ForeColor = System.Drawing.Color.Blue
         Me.GroupBox3.Location = New System.Drawing.Point(8, 16)
         Me.GroupBox3.Name = "GroupBox3"
@@ -361,12 +361,12 @@ Partial Class Settings
         Me.Label4.TabIndex = 26
         Me.Label4.Text = "Smaller File Size"
         '
-        'TrackBar1
+        'TrackMP3
         '
-        Me.TrackBar1.Location = New System.Drawing.Point(88, 48)
-        Me.TrackBar1.Name = "TrackBar1"
-        Me.TrackBar1.Size = New System.Drawing.Size(164, 42)
-        Me.TrackBar1.TabIndex = 25
+        Me.TrackMP3.Location = New System.Drawing.Point(88, 48)
+        Me.TrackMP3.Name = "TrackMP3"
+        Me.TrackMP3.Size = New System.Drawing.Size(164, 42)
+        Me.TrackMP3.TabIndex = 25
         '
         'TabPage3
         '
@@ -598,7 +598,7 @@ Partial Class Settings
         Me.GroupBox2.ResumeLayout(False)
         Me.TabPage2.ResumeLayout(False)
         Me.GroupBox3.ResumeLayout(False)
-        CType(Me.TrackBar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.TrackMP3, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage3.ResumeLayout(False)
         Me.GroupBox4.ResumeLayout(False)
         CType(Me.TrackOgg, System.ComponentModel.ISupportInitialize).EndInit()

@@ -16,7 +16,7 @@ Public Class Settings
         ' The OGG slider runs 0 to 11 but the stored quality is one lower, so -1 to 10. For
         ' example, slider 6 is saved as 5.
         ini.Write("GENERAL", "oggquality", TrackOgg.Value - 1)
-        ini.Write("GENERAL", "mp3rate", TrackBar1.Value)
+        ini.Write("GENERAL", "mp3rate", TrackMP3.Value)
         ini.Write("GENERAL", "wmarate", TrackWMA.Value)
         ' Format is the list position in DropFormat: MP3, OGG, WMA, FLAC, WAV. Reordering those
         ' items changes what stored numbers mean.
@@ -57,10 +57,10 @@ Public Class Settings
         ' The ranges must be set before the stored values are assigned, because a TrackBar throws
         ' when Value falls outside Minimum to Maximum. With Maximum set to UBound, every slider
         ' position is a valid array index.
-        TrackBar1.Maximum = UBound(MP3Freqs)
+        TrackMP3.Maximum = UBound(MP3Freqs)
         TrackWMA.Minimum = 0
         TrackWMA.Maximum = UBound(WMAFreqs)
-        TrackBar1.Minimum = 0
+        TrackMP3.Minimum = 0
 
         ' The values are stored with Boolean.ToString, so "True" and "False" convert back with
         ' CBool.
@@ -71,7 +71,7 @@ Public Class Settings
         ' This undoes the minus one applied on save. A stored 5 puts the slider at 6, and the
         ' label shows 5 again.
         TrackOgg.Value = ini.ReadInteger("GENERAL", "oggquality", 5) + 1
-        TrackBar1.Value = ini.ReadInteger("GENERAL", "mp3rate", 9)
+        TrackMP3.Value = ini.ReadInteger("GENERAL", "mp3rate", 9)
         TrackFlac.Value = ini.ReadInteger("GENERAL", "FlacLevel", 6)
 
         lblStatOgg.Text = Trim(CStr(TrackOgg.Value - 1))
@@ -79,7 +79,7 @@ Public Class Settings
         lblstatwma.Text = WMAFreqs(TrackWMA.Value).ToString & " kb/s"
         lblflacstat.Text = TrackFlac.Value.ToString
         TxtFormat.Text = ini.ReadString("GENERAL", "FolderFormat", "<artist>\<album>\<number>-<title>")
-        lblstat.Text = MP3Freqs(TrackBar1.Value).ToString & " kb/s"
+        lblstat.Text = MP3Freqs(TrackMP3.Value).ToString & " kb/s"
 
         ' The list is cleared first because Restore calls this again, and the items would
         ' otherwise be added twice.
@@ -127,7 +127,7 @@ Public Class Settings
 
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
+    Private Sub CmdBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdBrowse.Click
 
         Dim dia As New DirectoryDialog
 
@@ -154,9 +154,9 @@ Public Class Settings
         CmdApply.Enabled = True
     End Sub
 
-    Private Sub TrackBar1_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackBar1.Scroll
+    Private Sub TrackMP3_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackMP3.Scroll
         CmdApply.Enabled = True
-        lblstat.Text = MP3Freqs(TrackBar1.Value).ToString & " kb/s"
+        lblstat.Text = MP3Freqs(TrackMP3.Value).ToString & " kb/s"
     End Sub
 
     Private Sub TrackOgg_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackOgg.Scroll

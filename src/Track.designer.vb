@@ -16,7 +16,7 @@ Partial Class Track
     Friend WithEvents TrackNbr As System.Windows.Forms.Label
     Friend WithEvents PlayTime As System.Windows.Forms.Label
     Friend WithEvents lblSize As System.Windows.Forms.Label
-    Friend WithEvents ChkChk As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkRip As System.Windows.Forms.CheckBox
     Friend WithEvents CmdCont As System.Windows.Forms.Button
 
     'Required by the Windows Form Designer
@@ -31,7 +31,7 @@ Partial Class Track
         Me.TrackNbr = New System.Windows.Forms.Label
         Me.PlayTime = New System.Windows.Forms.Label
         Me.lblSize = New System.Windows.Forms.Label
-        Me.ChkChk = New System.Windows.Forms.CheckBox
+        Me.ChkRip = New System.Windows.Forms.CheckBox
         Me.CmdCont = New System.Windows.Forms.Button
         Me.LngLength = New System.Windows.Forms.Label
         Me.SuspendLayout()
@@ -66,12 +66,12 @@ Partial Class Track
         Me.lblSize.Size = New System.Drawing.Size(64, 16)
         Me.lblSize.TabIndex = 3
         '
-        'ChkChk
+        'ChkRip
         '
-        Me.ChkChk.Location = New System.Drawing.Point(0, 0)
-        Me.ChkChk.Name = "ChkChk"
-        Me.ChkChk.Size = New System.Drawing.Size(16, 16)
-        Me.ChkChk.TabIndex = 4
+        Me.ChkRip.Location = New System.Drawing.Point(0, 0)
+        Me.ChkRip.Name = "ChkRip"
+        Me.ChkRip.Size = New System.Drawing.Size(16, 16)
+        Me.ChkRip.TabIndex = 4
         '
         'CmdCont
         '
@@ -96,7 +96,7 @@ Partial Class Track
         Me.BackColor = System.Drawing.Color.WhiteSmoke
         Me.Controls.Add(Me.LngLength)
         Me.Controls.Add(Me.CmdCont)
-        Me.Controls.Add(Me.ChkChk)
+        Me.Controls.Add(Me.ChkRip)
         Me.Controls.Add(Me.lblSize)
         Me.Controls.Add(Me.PlayTime)
         Me.Controls.Add(Me.TrackNbr)

@@ -10,12 +10,12 @@ Public Class DiscTests
         AddTrack(2, 440)
         AddTrack(63, 440)
         Dim window As Main = OpenMain()
-        Assert.Equal("[D:\]   STUB CD-ROM", window.DropDevicew.SelectedItem)
+        Assert.Equal("[D:\]   STUB CD-ROM", window.DropDevice.SelectedItem)
         Dim tracks As Track() = Rows(window)
         Assert.Equal({"1", "2"}, tracks.Select(Function(t) t.TrackNbr.Text))
         Assert.Equal({"0:02", "1:03"}, tracks.Select(Function(t) t.PlayTime.Text))
         Assert.Equal({"0.34 MB", "10.6 MB"}, tracks.Select(Function(t) t.lblSize.Text))
-        Assert.True(tracks.All(Function(t) t.ChkChk.Checked))
+        Assert.True(tracks.All(Function(t) t.ChkRip.Checked))
         Assert.True(window.cmdrip.Enabled)
     End Sub
 
@@ -24,7 +24,7 @@ Public Class DiscTests
         Dim early As New Main
         early.Show()
         early.Close()
-        Assert.Equal("[D:\]   STUB CD-ROM", OpenMain().DropDevicew.SelectedItem)
+        Assert.Equal("[D:\]   STUB CD-ROM", OpenMain().DropDevice.SelectedItem)
     End Sub
 
     <Fact>

@@ -24,7 +24,7 @@ Public Class MainWindowTests
         Dim window As Main = OpenMain()
         window.CmdAbout.PerformClick()
         Assert.Contains("Version 2.70", Messages.Single)
-        Raise(window.PictureBox1, "Click", EventArgs.Empty)
+        Raise(window.PicMinimize, "Click", EventArgs.Empty)
         WaitFor(Function() window.WindowState = FormWindowState.Minimized, 5)
         window.CmdExit.PerformClick()
         Assert.True(window.IsDisposed)
@@ -61,14 +61,14 @@ Public Class MainWindowTests
     Public Sub BrowseTakesTheChosenFolderAndCancelKeepsTheOld()
         Dim window As Main = OpenMain()
         Answer("DialogForm", Sub(dialog) Click(dialog, "Cancel"))
-        window.Button6.PerformClick()
+        window.CmdBrowse.PerformClick()
         Assert.Equal(Output, window.TxtPath.Text)
         Answer("DialogForm", Sub(dialog)
                                  Dim tree As TreeView = dialog.Controls.OfType(Of TreeView).Single
                                  tree.SelectedNode = tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "Personal")
                                  Click(dialog, "OK")
                              End Sub)
-        window.Button6.PerformClick()
+        window.CmdBrowse.PerformClick()
         Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.Personal), window.TxtPath.Text)
     End Sub
 

@@ -64,7 +64,7 @@ Public MustInherit Class ProgramTest
         Dim window As New Main
         Forms.Add(window)
         window.Show()
-        WaitFor(Function() window.DropDevicew.SelectedIndex >= 0 AndAlso Not window.PanelStatus.Visible)
+        WaitFor(Function() window.DropDevice.SelectedIndex >= 0 AndAlso Not window.PanelStatus.Visible)
         Return window
     End Function
 

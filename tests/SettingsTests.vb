@@ -53,8 +53,8 @@ Public Class SettingsTests
                          Assert.False(dialog.CmdApply.Enabled)
                          dialog.TrackOgg.Value = 11
                          Raise(dialog.TrackOgg, "Scroll", EventArgs.Empty)
-                         dialog.TrackBar1.Value = 13
-                         Raise(dialog.TrackBar1, "Scroll", EventArgs.Empty)
+                         dialog.TrackMP3.Value = 13
+                         Raise(dialog.TrackMP3, "Scroll", EventArgs.Empty)
                          dialog.TrackWMA.Value = 9
                          Raise(dialog.TrackWMA, "Scroll", EventArgs.Empty)
                          Assert.Equal("10", dialog.lblStatOgg.Text)
