@@ -279,8 +279,8 @@ Public Class Main
         fdbh.Version = "1.0"
         fdbh.SetDefaultSiteAddress("freedb.freedb.org")
 
-        Dim okok As Boolean
-        okok = True
+        Dim lookupok As Boolean
+        lookupok = True
         Try
             strStat = fdbh.Query(CD_ID_Parsed, res, MyQueryResults)
         Catch ex As Exception
@@ -306,14 +306,14 @@ Public Class Main
                             strStat = fdbh.Query(CD_ID_Parsed, res, MyQueryResults)
                         Catch
 
-                            okok = False
+                            lookupok = False
                         End Try
                     End Try
                 End Try
             End Try
         End Try
 
-        If okok = True Then
+        If lookupok = True Then
 
             Try
 
@@ -331,7 +331,7 @@ Public Class Main
             End Try
         End If
 
-        If okok = True Then
+        If lookupok = True Then
             Try
                 strStat = fdbh.Read(res, Entry)
 
@@ -346,7 +346,7 @@ Public Class Main
 
         'Set track information - and populate tracks panel
         Dim tracknum As Integer = 0
-        If okok = True Then
+        If lookupok = True Then
             Try
                 Dim itr2 As ITrackEnumerator = Entry.Tracks.GetEnumerator()
                 Dim curTrack As Freedb.Track
@@ -451,16 +451,16 @@ Public Class Main
             For i As Integer = 0 To 5
 
                 'Just drive assosciated
-                Dim drivedescr2 As String
+                Dim drivedescr As String
                 Try
-                    drivedescr2 = Bass.BASS_CD_GetDriveDescription(i)
+                    drivedescr = Bass.BASS_CD_GetDriveDescription(i)
 
-                    If drivedescr2 <> "" Then
+                    If drivedescr <> "" Then
                         'Just Drive assosciated 
-                        drivedescr2 = Replace(drivedescr2, "_", " ")
-                        drivedescr2 = Trim(drivedescr2)
-                        Dim drivenum2 As Integer = Bass.BASS_CD_GetDriveLetter(i)
-                        DropDevice.Items.Add("[" + Chr(65 + drivenum2) + ":\]   " + drivedescr2)
+                        drivedescr = Replace(drivedescr, "_", " ")
+                        drivedescr = Trim(drivedescr)
+                        Dim driveletter As Integer = Bass.BASS_CD_GetDriveLetter(i)
+                        DropDevice.Items.Add("[" + Chr(65 + driveletter) + ":\]   " + drivedescr)
 
                         Drives.Add(i)
                     End If
@@ -595,8 +595,8 @@ Public Class Main
         Dim batfile As String
         Dim drivenum As Integer
 
-        Dim thiszero As Boolean = True
-        thiszero = ini.ReadBoolean("GENERAL", "LeadingZeros", True)
+        Dim leadingzeros As Boolean = True
+        leadingzeros = ini.ReadBoolean("GENERAL", "LeadingZeros", True)
 
         cmdrip.Enabled = False
         CmdWWW.Enabled = False
@@ -673,7 +673,7 @@ Public Class Main
 
                 Dim tracknum As String
 
-                If thiszero = True Then
+                If leadingzeros = True Then
                     tracknum = Microsoft.VisualBasic.Right("0" + Trim(totaltracknumber), 2)
 
                 Else
@@ -698,10 +698,10 @@ Public Class Main
                     Dim chan As Integer
 
                     If DropFormat.SelectedItem.ToString = "WMA" Then
-                        newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".wma", thiszero)
+                        newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".wma", leadingzeros)
                         If CreateOutputdir(newfilename) = False Then
                             Bass.BASS_StreamFree(Decstream)
-                            GoTo abbed
+                            GoTo aborted
                         End If
 
                         Dim Encstream As Integer = Bass.BASS_WMA_EncodeOpenFile(44100, 2, 65536, WMAFreqs(ini.ReadInteger("GENERAL", "WMARATE", 6)) * 1000, newfilename)
@@ -729,7 +729,7 @@ Public Class Main
                                     Bass.BASS_StreamFree(Decstream)
                                 Catch
                                 End Try
-                                GoTo abbed
+                                GoTo aborted
                             End If
                             Application.DoEvents()
                         Loop
@@ -739,15 +739,15 @@ Public Class Main
 
                     Else
                         If DropFormat.SelectedItem.ToString = "WAV" OrElse DropFormat.SelectedItem.ToString = "FLAC" Then
-                            Dim length As Integer
+                            Dim flags As Integer
                             Dim rip As Integer
                             Dim waveinfo As WAVEFORMAT
 
-                            Dim ob As Bass.BASS_CHANNELINFO
-                            Bass.BASS_ChannelGetInfo(Decstream, ob)
-                            length = ob.flags
+                            Dim info As Bass.BASS_CHANNELINFO
+                            Bass.BASS_ChannelGetInfo(Decstream, info)
+                            flags = info.flags
 
-                            chan = ob.chan
+                            chan = info.chan
                             If chan > 2 Then
                                 chan = 2
                             End If
@@ -755,7 +755,7 @@ Public Class Main
                             waveinfo.wFormatTag = 1
                             waveinfo.nChannels = chan
                             Bass.BASS_ChannelGetAttributes(Decstream, waveinfo.nSamplesPerSec, -1, -1)
-                            waveinfo.wBitsPerSample = IIf(length And Bass.BASS_SAMPLE_8BITS, 8, 16)
+                            waveinfo.wBitsPerSample = IIf(flags And Bass.BASS_SAMPLE_8BITS, 8, 16)
                             waveinfo.nBlockAlign = waveinfo.nChannels * waveinfo.wBitsPerSample / 8
                             waveinfo.nAvgBytesPerSec = waveinfo.nSamplesPerSec * waveinfo.nBlockAlign
 
@@ -777,10 +777,10 @@ Public Class Main
                                 FileOpen(rip, Application.StartupPath & "\" + "~tmp.wav", OpenMode.Binary, OpenAccess.Write)
 
                             Else
-                                newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".wav", thiszero)
+                                newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".wav", leadingzeros)
                                 If CreateOutputdir(newfilename) = False Then
                                     Bass.BASS_StreamFree(Decstream)
-                                    GoTo abbed
+                                    GoTo aborted
                                 End If
 
                                 FileOpen(rip, newfilename, OpenMode.Binary, OpenAccess.Write)
@@ -815,7 +815,7 @@ Public Class Main
                                         FileClose(rip)
                                     Catch
                                     End Try
-                                    GoTo abbed
+                                    GoTo aborted
                                 End If
 
                             Loop
@@ -842,9 +842,9 @@ Public Class Main
                                     File.Delete(Application.StartupPath & "\" + "~tmp.flac")
                                 End If
 
-                                newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".flac", thiszero)
+                                newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".flac", leadingzeros)
                                 If CreateOutputdir(newfilename) = False Then
-                                    GoTo abbed
+                                    GoTo aborted
                                 End If
                                 Dim runfile As System.IO.StreamWriter
                                 runfile = File.CreateText(Application.StartupPath + "\runit.bat")
@@ -882,12 +882,12 @@ Public Class Main
                                         thisbytes += 250000
                                         UpdateProgress(100 / (fulllen / 100 / (thisbytes / 100)))
                                         If Me.Created = False Or DoCancel = True Then
-                                            GoTo abbed
+                                            GoTo aborted
                                         Else
                                             System.Windows.Forms.Application.DoEvents()
 
-                                            Dim OBLAME As Process = Process.GetProcessById(ProcessId)
-                                            If OBLAME.HasExited Then Exit While
+                                            Dim flacprocess As Process = Process.GetProcessById(ProcessId)
+                                            If flacprocess.HasExited Then Exit While
                                         End If
                                     End While
                                 Catch ex As Exception
@@ -902,10 +902,10 @@ Public Class Main
 
                             If DropFormat.SelectedItem.ToString = "OGG" Then
                                 'encode to OGG
-                                newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".ogg", thiszero)
+                                newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".ogg", leadingzeros)
                                 If CreateOutputdir(newfilename) = False Then
                                     Bass.BASS_StreamFree(Decstream)
-                                    GoTo abbed
+                                    GoTo aborted
                                 End If
                                 Dim runfile As System.IO.StreamWriter
                                 runfile = File.CreateText(Application.StartupPath + "\runit.bat")
@@ -931,13 +931,13 @@ Public Class Main
 
                                     End If
                                 End If
-                                Dim pp As String
+                                Dim oggcmd As String
                                 runfile.WriteLine("oggenc -q " & Trim(ini.ReadString("General", "OggQuality", "5")) & " " & extratxt & "~tmp.wav" & " ~tmp.ogg")
                                 If Mid(TxtPath.Text, 1, 2) = "\\" Then
-                                    pp = ("oggenc -q " & Trim(ini.ReadString("General", "OggQuality", "5")) & " " & extratxt & "-o ~tmp.ogg" & " -")
+                                    oggcmd = ("oggenc -q " & Trim(ini.ReadString("General", "OggQuality", "5")) & " " & extratxt & "-o ~tmp.ogg" & " -")
 
                                 Else
-                                    pp = ("oggenc -q " & Trim(ini.ReadString("General", "OggQuality", "5")) & " " & extratxt & "-o " & """" & newfilename & """" & " -")
+                                    oggcmd = ("oggenc -q " & Trim(ini.ReadString("General", "OggQuality", "5")) & " " & extratxt & "-o " & """" & newfilename & """" & " -")
 
                                 End If
 
@@ -945,11 +945,11 @@ Public Class Main
                                 runfile.Close()
 
                                 txtarg = """" + Application.StartupPath + "\runit.bat" + """"
-                                EncodeStream(Decstream, pp, t.LngLength.Text)
+                                EncodeStream(Decstream, oggcmd, t.LngLength.Text)
                                 Bass.BASS_StreamFree(Decstream)
 
                                 If Me.Created = False Or DoCancel = True Then
-                                    GoTo abbed
+                                    GoTo aborted
                                 Else
 
                                     If Mid(TxtPath.Text, 1, 2) = "\\" Then
@@ -965,12 +965,12 @@ Public Class Main
 
                             If DropFormat.SelectedItem.ToString = "MP3" Then
                                 'encode to MP3
-                                newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".mp3", thiszero)
+                                newfilename = getoutputfilename(myformat, t.Title.Text, totaltracknumber.ToString, ".mp3", leadingzeros)
 
                                 batfile = batfile & " " & """" & BatchArg(newfilename) & """"
                                 If CreateOutputdir(newfilename) = False Then
                                     Bass.BASS_StreamFree(Decstream)
-                                    GoTo abbed
+                                    GoTo aborted
                                 End If
 
                                 Dim runfile As System.IO.StreamWriter
@@ -982,7 +982,7 @@ Public Class Main
                                 txtarg = """" + Application.StartupPath + "\runit.bat" + """"
                                 Dim extratxt As String = ""
 
-                                Dim ExtraTx2 As String
+                                Dim lamecmd As String
 
                                 extratxt = "--tt " + """" + Replace(t.Title.Text, """", """""""") + """" + " "
                                 extratxt = extratxt + "--ta " + """" + Replace(TxtArtist.Text, """", """""""") + """" + " "
@@ -1006,21 +1006,21 @@ Public Class Main
 
                                 If CBool(ini.ReadString("GENERAL", "VBR", "True")) = False Then
                                     runfile.WriteLine("lame -h -b " & MP3Freqs(ini.ReadInteger("GENERAL", "mp3rate", 9)).ToString & " " & extratxt & "~tmp.wav " + """" + newfilename + """")
-                                    ExtraTx2 = ("lame -h -b " & MP3Freqs(ini.ReadInteger("GENERAL", "mp3rate", 9)).ToString & " " & extratxt & "- " + """" + newfilename + """")
+                                    lamecmd = ("lame -h -b " & MP3Freqs(ini.ReadInteger("GENERAL", "mp3rate", 9)).ToString & " " & extratxt & "- " + """" + newfilename + """")
                                 Else
                                     runfile.WriteLine("lame -h --abr " & MP3Freqs(ini.ReadInteger("GENERAL", "mp3rate", 9)).ToString & " " & extratxt & "~tmp.wav ~tmp.mp3")
-                                    ExtraTx2 = ("lame -h --abr " & MP3Freqs(ini.ReadInteger("GENERAL", "mp3rate", 9)).ToString & " " & extratxt & "- " + """" + newfilename + """")
+                                    lamecmd = ("lame -h --abr " & MP3Freqs(ini.ReadInteger("GENERAL", "mp3rate", 9)).ToString & " " & extratxt & "- " + """" + newfilename + """")
                                 End If
                                 runfile.Flush()
                                 runfile.Close()
 
                                 txtarg = """" + Application.StartupPath + "\runit.bat" + """"
 
-                                EncodeStream(Decstream, ExtraTx2, t.LngLength.Text)
+                                EncodeStream(Decstream, lamecmd, t.LngLength.Text)
                                 Bass.BASS_StreamFree(Decstream)
 
                                 If Me.Created = False Or DoCancel = True Then
-                                    GoTo abbed
+                                    GoTo aborted
                                 End If
                             End If
 
@@ -1064,15 +1064,15 @@ Public Class Main
 
             TimerCheckDrive.Enabled = True
             timeend = Now()
-            Dim hours As Integer = Int(DateDiff(DateInterval.Second, timestart, timeend) / 60)
+            Dim minutes As Integer = Int(DateDiff(DateInterval.Second, timestart, timeend) / 60)
             Dim secs As Long = DateDiff(DateInterval.Second, timestart, timeend) - CInt(Int(DateDiff(DateInterval.Second, timestart, timeend) / 60)) * 60
-            Dim txthours As String
+            Dim txtminutes As String
             Dim txtsecs As String
             Dim andthe As String
-            If hours = 1 Then
-                txthours = "1 minute"
-            ElseIf hours > 1 Then
-                txthours = hours.ToString + " minutes"
+            If minutes = 1 Then
+                txtminutes = "1 minute"
+            ElseIf minutes > 1 Then
+                txtminutes = minutes.ToString + " minutes"
             End If
 
             If secs = 1 Then
@@ -1081,16 +1081,16 @@ Public Class Main
                 txtsecs = secs.ToString + " seconds"
             End If
 
-            If txthours <> "" And txtsecs <> "" Then
+            If txtminutes <> "" And txtsecs <> "" Then
                 andthe = " and "
             End If
-            MsgBox(("Ripping Complete." + Chr(13) + Chr(10) + Chr(13) + Chr(10) + "Took: ") + txthours + andthe + txtsecs + ".", vbInformation)
+            MsgBox(("Ripping Complete." + Chr(13) + Chr(10) + Chr(13) + Chr(10) + "Took: ") + txtminutes + andthe + txtsecs + ".", vbInformation)
             DeleteTempFiles()
             Me.Refresh()
 
             Exit Sub
         End If
-abbed:
+aborted:
 
         Try
             Bass.BASS_CD_Door(drivenum, Bass.BASSCDDOOR.BASS_CD_DOOR_UNLOCK)
@@ -1141,12 +1141,6 @@ abbed:
 
     End Sub
 
-    Public Function ReplaceInvalidChars2(ByVal ReplaceString As String) As String
-
-        Return ReplaceInvalidFileChars(ReplaceString)
-
-    End Function
-
     Public Function ReplaceInvalidFileChars(ByVal InputString As String) As String
         Dim InvalidChars As String
         Dim i As Integer
@@ -1159,11 +1153,6 @@ abbed:
         Next
         Return InputString
 
-    End Function
-
-    Public Function ReplaceInvalidChars3(ByVal ReplaceString As String) As String
-
-        Return ReplaceInvalidFileChars(ReplaceString)
     End Function
 
     Private Sub CmdSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSettings.Click
@@ -1265,7 +1254,7 @@ abbed:
             ReDim buff(299999)
 
             ReDim Preserve buff(Bass.BASS_ChannelGetData(EncStream, buff(0), 300000) - 1)
-            Dim ret As Long = Bass.BASS_Encode_Write(EncStream, buff(0), UBound(buff) + 1)
+            Bass.BASS_Encode_Write(EncStream, buff(0), UBound(buff) + 1)
             cThisBytes += 300000
             UpdateProgress(100 / (ln / 100 / (cThisBytes / 100)))
             'we need to sleep for a little bit here
@@ -1305,18 +1294,18 @@ endit:
 
     Private Function getoutputfilename(ByVal txtformat As String, ByVal trackname As String, ByVal tracknum As String, ByVal extension As String, ByVal leadingzeros As Boolean) As String
 
-        If Trim(ReplaceInvalidChars2(trackname)) = "" Then
+        If Trim(ReplaceInvalidFileChars(trackname)) = "" Then
             trackname = "Track " + tracknum
         End If
         If leadingzeros = True Then
             tracknum = Microsoft.VisualBasic.Right("0" + tracknum, 2)
         End If
         txtformat = Replace(txtformat, "<number>", tracknum)
-        txtformat = Replace(txtformat, "<title>", ReplaceInvalidChars2(trackname))
-        txtformat = Replace(txtformat, "<album>", ReplaceInvalidChars2(TxtAlbum.Text))
-        txtformat = Replace(txtformat, "<artist>", ReplaceInvalidChars2(TxtArtist.Text))
-        txtformat = Replace(txtformat, "<genre>", ReplaceInvalidChars2(TxtGenre.Text))
-        txtformat = Replace(txtformat, "<year>", ReplaceInvalidChars2(TxtYear.Text))
+        txtformat = Replace(txtformat, "<title>", ReplaceInvalidFileChars(trackname))
+        txtformat = Replace(txtformat, "<album>", ReplaceInvalidFileChars(TxtAlbum.Text))
+        txtformat = Replace(txtformat, "<artist>", ReplaceInvalidFileChars(TxtArtist.Text))
+        txtformat = Replace(txtformat, "<genre>", ReplaceInvalidFileChars(TxtGenre.Text))
+        txtformat = Replace(txtformat, "<year>", ReplaceInvalidFileChars(TxtYear.Text))
         txtformat = Trim(txtformat)
 
         'Remove double spaces, etc
@@ -1330,7 +1319,7 @@ endit:
         'Remove Leading/Trailing Slashes
         For i = 0 To 60
             If Len(txtformat) < 2 Then
-                txtformat = ReplaceInvalidChars2(trackname)
+                txtformat = ReplaceInvalidFileChars(trackname)
             Else
                 If Microsoft.VisualBasic.Left(txtformat, 1) = "\" Then
                     txtformat = Mid(txtformat, 2)
@@ -1364,7 +1353,7 @@ endit:
             extension = Mid(extension, 2)
         End If
 
-        txtformat = ReplaceInvalidChars3(txtformat)
+        txtformat = ReplaceInvalidFileChars(txtformat)
 
         txtformat = outputpath + "\" + txtformat + "." + Trim(extension)
 
